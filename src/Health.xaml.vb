@@ -1,0 +1,47 @@
+Imports PackageIO
+Public Class Health
+    Dim FilePath As String
+    Dim InfAmmo, MaxLoot, NumSlots, MaxMoney As String
+    Dim MaxLoot1, fBarXP, fBarXP1, fBarTotalXP As String
+    Dim fCurrentLevel, fAvailableUpgradeLevels, setPlayerProgressionLevel As String
+    Dim Money, Money1, Stat, enable, enable1, AutoD, AutoR, a As String
+    Private Sub Read()
+        Dim reader = New Reader(FilePath, Endian.Little)
+        ' Each value starts 5 bytes past the first match of its marker; any later matches are
+        ' ignored.
+        Stat = reader.SearchString("B5B51156")(0) + 5
+        reader.Position = Stat
+        TextBox6.Text = reader.ReadSingle
+        a = reader.SearchString("9951")(0) + 5
+        reader.Position = a
+        TextBox5.Text = reader.ReadSingle
+    End Sub
+    Private Sub WriteFile()
+        ' Uses the offsets Read found, so Read must run first on this same file.
+        Dim Writer = New Writer(FilePath, Endian.Little)
+        Writer.Position = a
+        ' CSng throws on non-numeric text; if TextBox6 fails, TextBox5 is already written.
+        Writer.WriteSingle(CSng(TextBox5.Text))
+        Writer.Position = Stat
+        Writer.WriteSingle(CSng(TextBox6.Text))
+    End Sub
+    Sub New()
+        ' This call is required by the designer.
+        InitializeComponent()
+        With OFD
+            .Title = "Title"
+        End With
+        If OFD.ShowDialog() = True Then
+            FilePath = OFD.FileName
+            Read()
+            MessageBox.Show(OFD.FileName)
+        End If
+
+    End Sub
+
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Button3.Click
+        WriteFile()
+        MsgBox("Successfully Modded")
+    End Sub
+
+End Class

@@ -1,0 +1,53 @@
+Imports System.Windows
+Imports PackageIO
+Partial Public Class Level
+    Dim FilePath As String
+    Dim InfAmmo, MaxLoot, NumSlots, MaxMoney, MaxLoot1, fBarXP, fBarXP1, fBarTotalXP, fCurrentLevel,
+    fAvailableUpgradeLevels, setPlayerProgressionLevel, Money, Money1, Stat, enable, enable1, AutoD, AutoR As String
+
+    Private Sub Read()
+        Dim Reader As New PackageIO.Reader(FilePath, 1, 0, IO.FileAccess.Read, IO.FileShare.ReadWrite)
+        fCurrentLevel = Reader.SearchString("FCA43B0B", 3)(0) + 5
+        ' The offset kept for writing is the reader position after the search, taken before
+        ' ReadInt32 moves it, so WriteFile overwrites the same four bytes.
+        fCurrentLevel = Reader.Position
+        TextBox1.Text = Reader.ReadInt32
+        fAvailableUpgradeLevels = Reader.SearchString("7874958E", 3)(0) + 5
+        fAvailableUpgradeLevels = Reader.Position
+        TextBox2.Text = Reader.ReadInt32
+        setPlayerProgressionLevel = Reader.SearchString("4A135C3F", 3)(0) + 5
+        setPlayerProgressionLevel = Reader.Position
+        TextBox3.Text = Reader.ReadInt32
+    End Sub
+
+    Private Sub WriteFile()
+        Dim Writer As New PackageIO.Writer(FilePath, 1, 0, IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite)
+        Writer.Position() = fCurrentLevel
+        ' The text converts implicitly to Integer, so non-numeric or out-of-range input raises an
+        ' exception.
+        Writer.WriteInt32(TextBox1.Text)
+        Writer.Position() = fAvailableUpgradeLevels
+        Writer.WriteInt32(TextBox2.Text)
+        Writer.Position() = setPlayerProgressionLevel
+        Writer.WriteInt32(TextBox3.Text)
+    End Sub
+
+    Public Sub New()
+        InitializeComponent()
+
+        ' Add any initialization after the InitializeComponent() call.
+
+        GlobalVariables.OFD.Title = "Title"
+        ' FilePath and the offsets are set only here, so Save depends on this dialog being
+        ' confirmed.
+        If GlobalVariables.OFD.ShowDialog = True Then : FilePath = GlobalVariables.OFD.FileName
+            Read()
+            MessageBox.Show(GlobalVariables.OFD.FileName)
+        End If
+    End Sub
+
+    Private Sub Button3_Click(sender As Object, e As RoutedEventArgs) Handles Button3.Click
+        WriteFile()
+        MsgBox("Successfully Modded")
+    End Sub
+End Class
