@@ -1,0 +1,73 @@
+' Stand-in for the PackageIO library, which no registry serves: only the members the screens
+' call. Values are read and written little-endian, in place in the file.
+Imports System.IO
+
+Public Enum Endian
+    Little = 1
+End Enum
+
+Public Class Reader
+    Inherits BinaryReader
+
+    Sub New(FilePath As String, Endian As Endian, Optional StartPosition As Long = 0,
+            Optional Access As FileAccess = FileAccess.Read, Optional Share As FileShare = FileShare.ReadWrite)
+        MyBase.New(New FileStream(FilePath, FileMode.Open, Access, Share))
+        Position = StartPosition
+    End Sub
+
+    Public Property Position As Long
+        Get
+            Return BaseStream.Position
+        End Get
+        Set(value As Long)
+            BaseStream.Position = value
+        End Set
+    End Property
+
+    ' The offsets of every place where the bytes that Hex spells occur, first to last. The second
+    ' argument is taken and not used.
+    Public Function SearchString(Hex As String, Optional Kind As Integer = 0) As Long()
+        Dim Pattern = Convert.FromHexString(Hex)
+        Position = 0
+        Dim Data = ReadBytes(CInt(BaseStream.Length))
+        Dim Found As New List(Of Long)
+        For i = 0 To Data.Length - Pattern.Length
+            Dim j = 0
+            While j < Pattern.Length AndAlso Data(i + j) = Pattern(j)
+                j += 1
+            End While
+            If j = Pattern.Length Then Found.Add(i)
+        Next
+        Return Found.ToArray()
+    End Function
+End Class
+
+Public Class Writer
+    Inherits BinaryWriter
+
+    Sub New(FilePath As String, Endian As Endian, Optional StartPosition As Long = 0, Optional Mode As FileMode = FileMode.Open,
+            Optional Access As FileAccess = FileAccess.Write, Optional Share As FileShare = FileShare.ReadWrite)
+        MyBase.New(New FileStream(FilePath, Mode, Access, Share))
+        Position = StartPosition
+    End Sub
+
+    Public Property Position As Long
+        Get
+            Return BaseStream.Position
+        End Get
+        Set(value As Long)
+            BaseStream.Position = value
+        End Set
+    End Property
+
+    ' Each write is flushed at once: the screens never close their Writer.
+    Public Sub WriteInt32(Value As Integer)
+        Write(Value)
+        Flush()
+    End Sub
+
+    Public Sub WriteSingle(Value As Single)
+        Write(Value)
+        Flush()
+    End Sub
+End Class
