@@ -1,0 +1,3 @@
+Module GlobalVariables
+    Public OFD As New Microsoft.Win32.OpenFileDialog
+End Module
