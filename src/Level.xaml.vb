@@ -8,15 +8,15 @@ Partial Public Class Level
     Private Sub Read()
         Dim Reader As New PackageIO.Reader(FilePath, 1, 0, IO.FileAccess.Read, IO.FileShare.ReadWrite)
         fCurrentLevel = Reader.SearchString("FCA43B0B", 3)(0) + 5
-        ' The offset kept for writing is the reader position after the search, taken before
-        ' ReadInt32 moves it, so WriteFile overwrites the same four bytes.
-        fCurrentLevel = Reader.Position
+        ' Each value starts 5 bytes past the first match of its marker; WriteFile overwrites the
+        ' same four bytes.
+        Reader.Position = fCurrentLevel
         TextBox1.Text = Reader.ReadInt32
         fAvailableUpgradeLevels = Reader.SearchString("7874958E", 3)(0) + 5
-        fAvailableUpgradeLevels = Reader.Position
+        Reader.Position = fAvailableUpgradeLevels
         TextBox2.Text = Reader.ReadInt32
         setPlayerProgressionLevel = Reader.SearchString("4A135C3F", 3)(0) + 5
-        setPlayerProgressionLevel = Reader.Position
+        Reader.Position = setPlayerProgressionLevel
         TextBox3.Text = Reader.ReadInt32
     End Sub
 
