@@ -7,29 +7,20 @@ Public Enum Endian
 End Enum
 
 Public Class Reader
-    Inherits BinaryReader
+    Inherits FileStream
 
     Sub New(FilePath As String, Endian As Endian, Optional StartPosition As Long = 0,
             Optional Access As FileAccess = FileAccess.Read, Optional Share As FileShare = FileShare.ReadWrite)
-        MyBase.New(New FileStream(FilePath, FileMode.Open, Access, Share))
+        MyBase.New(FilePath, FileMode.Open, Access, Share)
         Position = StartPosition
     End Sub
-
-    Public Property Position As Long
-        Get
-            Return BaseStream.Position
-        End Get
-        Set(value As Long)
-            BaseStream.Position = value
-        End Set
-    End Property
 
     ' The offsets of every place where the bytes that Hex spells occur, first to last. The second
     ' argument is taken and not used.
     Public Function SearchString(Hex As String, Optional Kind As Integer = 0) As Long()
         Dim Pattern = Convert.FromHexString(Hex)
         Position = 0
-        Dim Data = ReadBytes(CInt(BaseStream.Length))
+        Dim Data = ReadBytes(CInt(Length))
         Dim Found As New List(Of Long)
         For i = 0 To Data.Length - Pattern.Length
             Dim j = 0
@@ -40,34 +31,39 @@ Public Class Reader
         Next
         Return Found.ToArray()
     End Function
+
+    Public Function ReadInt32() As Integer
+        Return BitConverter.ToInt32(ReadBytes(4), 0)
+    End Function
+
+    Public Function ReadSingle() As Single
+        Return BitConverter.ToSingle(ReadBytes(4), 0)
+    End Function
+
+    Private Function ReadBytes(Count As Integer) As Byte()
+        Dim Bytes(Count - 1) As Byte
+        ReadExactly(Bytes, 0, Count)
+        Return Bytes
+    End Function
 End Class
 
 Public Class Writer
-    Inherits BinaryWriter
+    Inherits FileStream
 
     Sub New(FilePath As String, Endian As Endian, Optional StartPosition As Long = 0, Optional Mode As FileMode = FileMode.Open,
             Optional Access As FileAccess = FileAccess.Write, Optional Share As FileShare = FileShare.ReadWrite)
-        MyBase.New(New FileStream(FilePath, Mode, Access, Share))
+        MyBase.New(FilePath, Mode, Access, Share)
         Position = StartPosition
     End Sub
 
-    Public Property Position As Long
-        Get
-            Return BaseStream.Position
-        End Get
-        Set(value As Long)
-            BaseStream.Position = value
-        End Set
-    End Property
-
     ' Each write is flushed at once: the screens never close their Writer.
     Public Sub WriteInt32(Value As Integer)
-        Write(Value)
+        Write(BitConverter.GetBytes(Value), 0, 4)
         Flush()
     End Sub
 
     Public Sub WriteSingle(Value As Single)
-        Write(Value)
+        Write(BitConverter.GetBytes(Value), 0, 4)
         Flush()
     End Sub
 End Class
