@@ -15,6 +15,7 @@ Public Class Health
         a = reader.SearchString("9951")(0) + 5
         reader.Position = a
         TextBox5.Text = reader.ReadSingle
+        reader.Close()
     End Sub
     Private Sub WriteFile()
         ' Uses the offsets Read found, so Read must run first on this same file.
@@ -24,6 +25,7 @@ Public Class Health
         Writer.WriteSingle(CSng(TextBox5.Text))
         Writer.Position = Stat
         Writer.WriteSingle(CSng(TextBox6.Text))
+        Writer.Close()
     End Sub
     Sub New()
         ' This call is required by the designer.

@@ -18,6 +18,7 @@ Partial Public Class Level
         setPlayerProgressionLevel = Reader.SearchString("4A135C3F", 3)(0) + 5
         Reader.Position = setPlayerProgressionLevel
         TextBox3.Text = Reader.ReadInt32
+        Reader.Close()
     End Sub
 
     Private Sub WriteFile()
@@ -30,6 +31,7 @@ Partial Public Class Level
         Writer.WriteInt32(TextBox2.Text)
         Writer.Position() = setPlayerProgressionLevel
         Writer.WriteInt32(TextBox3.Text)
+        Writer.Close()
     End Sub
 
     Public Sub New()

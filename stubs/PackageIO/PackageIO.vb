@@ -56,14 +56,11 @@ Public Class Writer
         Position = StartPosition
     End Sub
 
-    ' Each write is flushed at once: the screens never close their Writer.
     Public Sub WriteInt32(Value As Integer)
         Write(BitConverter.GetBytes(Value), 0, 4)
-        Flush()
     End Sub
 
     Public Sub WriteSingle(Value As Single)
         Write(BitConverter.GetBytes(Value), 0, 4)
-        Flush()
     End Sub
 End Class
