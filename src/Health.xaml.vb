@@ -19,12 +19,13 @@ Public Class Health
     End Sub
     Private Sub WriteFile()
         ' Uses the offsets Read found, so Read must run first on this same file.
+        ' CSng throws on non-numeric or out-of-range text, here before anything is written.
+        Dim Values() As Single = {CSng(TextBox5.Text), CSng(TextBox6.Text)}
         Dim Writer = New Writer(FilePath, Endian.Little)
         Writer.Position = a
-        ' CSng throws on non-numeric text; if TextBox6 fails, TextBox5 is already written.
-        Writer.WriteSingle(CSng(TextBox5.Text))
+        Writer.WriteSingle(Values(0))
         Writer.Position = Stat
-        Writer.WriteSingle(CSng(TextBox6.Text))
+        Writer.WriteSingle(Values(1))
         Writer.Close()
     End Sub
     Sub New()
@@ -42,8 +43,12 @@ Public Class Health
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles Button3.Click
-        WriteFile()
-        MsgBox("Successfully Modded")
+        Try
+            WriteFile()
+            MsgBox("Successfully Modded")
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 
 End Class

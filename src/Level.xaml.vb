@@ -22,15 +22,16 @@ Partial Public Class Level
     End Sub
 
     Private Sub WriteFile()
+        ' The text converts implicitly to Integer, so non-numeric or out-of-range input raises an
+        ' exception, here before anything is written.
+        Dim Values() As Integer = {TextBox1.Text, TextBox2.Text, TextBox3.Text}
         Dim Writer As New PackageIO.Writer(FilePath, 1, 0, IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite)
         Writer.Position() = fCurrentLevel
-        ' The text converts implicitly to Integer, so non-numeric or out-of-range input raises an
-        ' exception.
-        Writer.WriteInt32(TextBox1.Text)
+        Writer.WriteInt32(Values(0))
         Writer.Position() = fAvailableUpgradeLevels
-        Writer.WriteInt32(TextBox2.Text)
+        Writer.WriteInt32(Values(1))
         Writer.Position() = setPlayerProgressionLevel
-        Writer.WriteInt32(TextBox3.Text)
+        Writer.WriteInt32(Values(2))
         Writer.Close()
     End Sub
 
@@ -49,7 +50,11 @@ Partial Public Class Level
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As RoutedEventArgs) Handles Button3.Click
-        WriteFile()
-        MsgBox("Successfully Modded")
+        Try
+            WriteFile()
+            MsgBox("Successfully Modded")
+        Catch ex As Exception When TypeOf ex Is InvalidCastException OrElse TypeOf ex Is OverflowException
+            MsgBox(ex.Message)
+        End Try
     End Sub
 End Class
