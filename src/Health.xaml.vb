@@ -36,9 +36,15 @@ Public Class Health
         End With
         If OFD.ShowDialog() = True Then
             FilePath = OFD.FileName
-            Read()
-            MessageBox.Show(OFD.FileName)
+            Try
+                Read()
+                MessageBox.Show(OFD.FileName)
+            Catch ex As IndexOutOfRangeException
+                ' A marker is missing from this file, so there is nothing to save to.
+                FilePath = Nothing
+            End Try
         End If
+        Button3.IsEnabled = FilePath IsNot Nothing
 
     End Sub
 

@@ -44,9 +44,15 @@ Partial Public Class Level
         ' FilePath and the offsets are set only here, so Save depends on this dialog being
         ' confirmed.
         If GlobalVariables.OFD.ShowDialog = True Then : FilePath = GlobalVariables.OFD.FileName
-            Read()
-            MessageBox.Show(GlobalVariables.OFD.FileName)
+            Try
+                Read()
+                MessageBox.Show(GlobalVariables.OFD.FileName)
+            Catch ex As IndexOutOfRangeException
+                ' A marker is missing from this file, so there is nothing to save to.
+                FilePath = Nothing
+            End Try
         End If
+        Button3.IsEnabled = FilePath IsNot Nothing
     End Sub
 
     Private Sub Button3_Click(sender As Object, e As RoutedEventArgs) Handles Button3.Click
